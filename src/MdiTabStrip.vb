@@ -13,12 +13,14 @@ Public Class MdiTabStrip
     Public Event MdiTabClicked As EventHandler(Of MdiTabStripTabClickedEventArgs)
 
     Private mdiParent As Form
+    Private tabList As New ContextMenus.TabListContextMenu
 
     Public Sub New()
         MyBase.New()
         Me.Dock = DockStyle.Top
         Me.GripStyle = ToolStripGripStyle.Hidden
         Me.Renderer = New Renderers.TabStripRenderer
+        Me.ContextMenuStrip = tabList
     End Sub
 
     ''' <summary>
@@ -41,6 +43,7 @@ Public Class MdiTabStrip
             AddHandler tab.Click, AddressOf TabClicked
             AddHandler child.FormClosed, AddressOf MdiChildClosed
             Me.Items.Add(tab)
+            tabList.Items.Add(New MenuItems.MdiTabMenuItem(tab, AddressOf TabListItemClicked) With {.Text = child.Text})
             RaiseEvent MdiTabAdded(Me, New MdiTabStripTabEventArgs(tab))
         End If
         Me.Invalidate()
@@ -48,6 +51,8 @@ Public Class MdiTabStrip
 
     Private Sub MdiChildClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs)
         Dim tab As MdiTab = FindTab(CType(sender, Form))
+        ' The tab list holds an entry for each tab, in the same order
+        tabList.Items.RemoveAt(Me.Items.IndexOf(tab))
         Me.Items.Remove(tab)
         RaiseEvent MdiTabRemoved(Me, New MdiTabStripTabEventArgs(tab))
     End Sub
@@ -56,6 +61,19 @@ Public Class MdiTabStrip
         Dim tab As MdiTab = CType(sender, MdiTab)
         tab.Form.Activate()
         RaiseEvent MdiTabClicked(Me, New MdiTabStripTabClickedEventArgs(tab))
+    End Sub
+
+    ''' <summary>
+    ''' A click on an entry's cross closes its window; elsewhere it activates the window
+    ''' </summary>
+    Private Sub TabListItemClicked(ByVal sender As Object, ByVal e As EventArgs)
+        Dim item As MenuItems.MdiTabMenuItem = CType(sender, MenuItems.MdiTabMenuItem)
+        If Renderers.TabStripRenderer.IsOverCross(item) Then
+            item.OwnerForm.Close()
+        Else
+            item.OwnerForm.Activate()
+            tabList.CheckOnly(item)
+        End If
     End Sub
 
     Private Function FindTab(ByVal child As Form) As MdiTab

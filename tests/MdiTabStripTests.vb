@@ -20,6 +20,10 @@ Public Class MdiTabStripTests
         Return CType(strip.Items(index), MdiTab)
     End Function
 
+    Private Shared Function Texts(ByVal items As ToolStripItemCollection) As IEnumerable(Of String)
+        Return items.Cast(Of ToolStripItem).Select(Function(item) item.Text)
+    End Function
+
     <Fact>
     Public Sub TabsFollowTheChildWindows()
         Dim added As New List(Of String), removed As New List(Of MdiTab)
@@ -27,7 +31,7 @@ Public Class MdiTabStripTests
         AddHandler strip.MdiTabRemoved, Sub(s, e) removed.Add(e.MdiTab)
         Using parent As Form = Host("One", "Two")
             Assert.Equal({"One", "Two"}, added)
-            Assert.Equal({"One", "Two"}, strip.Items.Cast(Of ToolStripItem).Select(Function(t) t.Text))
+            Assert.Equal({"One", "Two"}, Texts(strip.Items))
             Assert.True(Tab(1).IsActive)
             Assert.False(Tab(0).IsActive)
             Dim closed As MdiTab = Tab(1)
@@ -48,6 +52,42 @@ Public Class MdiTabStripTests
             Assert.Same(Tab(0), clicked)
             Assert.Same(Tab(0).Form, parent.ActiveMdiChild)
             Assert.True(Tab(0).IsActive)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TabListEntriesFollowTheWindows()
+        Using parent As Form = Host("One", "Two", "Three")
+            Dim list As ContextMenuStrip = strip.ContextMenuStrip
+            Assert.Equal({"One", "Two", "Three"}, Texts(list.Items))
+            Assert.Equal({False, False, True}, list.Items.Cast(Of ToolStripMenuItem).Select(Function(item) item.Checked))
+            Cursor.Position = Point.Empty
+            list.Items(0).PerformClick()
+            Assert.Same(Tab(0).Form, parent.ActiveMdiChild)
+            Assert.Equal({True, False, False}, list.Items.Cast(Of ToolStripMenuItem).Select(Function(item) item.Checked))
+            Tab(1).Form.Close()
+            Assert.Equal({"One", "Three"}, Texts(list.Items))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TabListDrawsEntriesFromTheirTabsAndTheirCrossCloses()
+        Using parent As Form = Host("One", "Two"), g As Graphics = parent.CreateGraphics()
+            Dim list As ContextMenuStrip = strip.ContextMenuStrip
+            Tab(0).Visible = False
+            Dim hidden As New ToolStripItemTextRenderEventArgs(g, list.Items(0), "One", Rectangle.Empty, Color.Black, list.Font, TextFormatFlags.Left)
+            Dim active As New ToolStripItemTextRenderEventArgs(g, list.Items(1), "Two", Rectangle.Empty, Color.Black, list.Font, TextFormatFlags.Left)
+            list.Renderer.DrawItemText(hidden)
+            list.Renderer.DrawItemText(active)
+            Assert.Equal({SystemColors.GrayText, Color.Black}, {hidden.TextColor, active.TextColor})
+            Assert.Equal({False, True}, {hidden.TextFont.Bold, active.TextFont.Bold})
+
+            list.Show(strip, Point.Empty)
+            Dim entry As ToolStripItem = list.Items(1)
+            Cursor.Position = list.PointToScreen(New Point(entry.Bounds.Right - 8, entry.Bounds.Top + entry.Height \ 2))
+            entry.PerformClick()
+            Assert.Equal({"One"}, Texts(list.Items))
+            Assert.Equal({"One"}, Texts(strip.Items))
         End Using
     End Sub
 End Class
