@@ -14,6 +14,9 @@ Public Class MdiTab
     Friend Sub New(ByVal childForm As Form)
         MyBase.New(childForm.Text)
         _form = childForm
+        ' Room after the title for the close cross that TabStripRenderer draws
+        Me.Padding = New Padding(0, 0, 14, 0)
+        Me.TextAlign = ContentAlignment.MiddleLeft
     End Sub
 
     Public ReadOnly Property Form() As Form

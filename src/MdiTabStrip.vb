@@ -57,10 +57,17 @@ Public Class MdiTabStrip
         RaiseEvent MdiTabRemoved(Me, New MdiTabStripTabEventArgs(tab))
     End Sub
 
+    ''' <summary>
+    ''' A click on the active tab's cross closes its window; any other click activates the tab's
+    ''' </summary>
     Private Sub TabClicked(ByVal sender As Object, ByVal e As EventArgs)
         Dim tab As MdiTab = CType(sender, MdiTab)
-        tab.Form.Activate()
-        RaiseEvent MdiTabClicked(Me, New MdiTabStripTabClickedEventArgs(tab))
+        If tab.IsActive AndAlso Renderers.TabStripRenderer.IsOverCross(tab) Then
+            tab.Form.Close()
+        Else
+            tab.Form.Activate()
+            RaiseEvent MdiTabClicked(Me, New MdiTabStripTabClickedEventArgs(tab))
+        End If
     End Sub
 
     ''' <summary>

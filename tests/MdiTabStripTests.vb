@@ -24,6 +24,14 @@ Public Class MdiTabStripTests
         Return items.Cast(Of ToolStripItem).Select(Function(item) item.Text)
     End Function
 
+    ''' <summary>
+    ''' Places the pointer on the item's close cross, at its right end, and clicks the item
+    ''' </summary>
+    Private Shared Sub ClickCross(ByVal item As ToolStripItem)
+        Cursor.Position = item.Owner.PointToScreen(New Point(item.Bounds.Right - 8, item.Bounds.Top + item.Height \ 2))
+        item.PerformClick()
+    End Sub
+
     <Fact>
     Public Sub TabsFollowTheChildWindows()
         Dim added As New List(Of String), removed As New List(Of MdiTab)
@@ -56,6 +64,22 @@ Public Class MdiTabStripTests
     End Sub
 
     <Fact>
+    Public Sub TabCrossClosesTheActiveWindowAndActivatesAnother()
+        Dim removed As MdiTab = Nothing
+        AddHandler strip.MdiTabRemoved, Sub(s, e) removed = e.MdiTab
+        Using parent As Form = Host("One", "Two")
+            ClickCross(Tab(0))
+            Assert.Same(Tab(0).Form, parent.ActiveMdiChild)
+            Assert.Null(removed)
+            Dim active As MdiTab = Tab(0)
+            ClickCross(active)
+            Assert.Same(active, removed)
+            Assert.Equal({"Two"}, Texts(strip.Items))
+            Assert.Equal({"Two"}, Texts(strip.ContextMenuStrip.Items))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TabListEntriesFollowTheWindows()
         Using parent As Form = Host("One", "Two", "Three")
             Dim list As ContextMenuStrip = strip.ContextMenuStrip
@@ -83,9 +107,7 @@ Public Class MdiTabStripTests
             Assert.Equal({False, True}, {hidden.TextFont.Bold, active.TextFont.Bold})
 
             list.Show(strip, Point.Empty)
-            Dim entry As ToolStripItem = list.Items(1)
-            Cursor.Position = list.PointToScreen(New Point(entry.Bounds.Right - 8, entry.Bounds.Top + entry.Height \ 2))
-            entry.PerformClick()
+            ClickCross(list.Items(1))
             Assert.Equal({"One"}, Texts(list.Items))
             Assert.Equal({"One"}, Texts(strip.Items))
         End Using
