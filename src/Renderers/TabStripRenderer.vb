@@ -39,15 +39,15 @@ Namespace Renderers
         End Sub
 
         ''' <summary>
-        ''' A tab shows its close cross after its title; a tab list entry is drawn from its tab's state: bold for the active window, grey for a
-        ''' tab the strip does not show, and with its cross while hovered
+        ''' A tab shows its close cross after its title, black while active and grey otherwise; a tab
+        ''' list entry is drawn from its tab's state: bold for the active window, grey for a tab the
+        ''' strip does not show, and with its cross while hovered
         ''' </summary>
         Protected Overrides Sub OnRenderItemText(ByVal e As ToolStripItemTextRenderEventArgs)
             Dim tab As MdiTab = TryCast(e.Item, MdiTab)
             Dim entry As MdiTabMenuItem = TryCast(e.Item, MdiTabMenuItem)
             If entry Is Nothing Then
                 MyBase.OnRenderItemText(e)
-                ' A tab's close cross: black on the active tab, grey on the others
                 If tab IsNot Nothing Then e.Graphics.DrawImage(If(tab.IsActive, Localization.GetBitmap, Localization.GetSecondaryBitmap), CrossBounds(tab))
                 Return
             End If
