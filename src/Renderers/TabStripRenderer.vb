@@ -15,7 +15,7 @@ Namespace Renderers
         ''' <summary>
         ''' Where an item's close cross stands, at its right end, in the item's coordinates
         ''' </summary>
-        Friend Shared Function CrossBounds(ByVal item As ToolStripItem) As Rectangle
+        Private Shared Function CrossBounds(ByVal item As ToolStripItem) As Rectangle
             Return New Rectangle(item.Width - CrossSize - 4, (item.Height - CrossSize) \ 2, CrossSize, CrossSize)
         End Function
 
