@@ -47,7 +47,7 @@ Namespace Localization
         '''<summary>
         '''  Looks up a localized resource of type System.Drawing.Icon similar to (Icon).
         '''</summary>
-        Friend ReadOnly Property GetIcon() As System.Drawing.Icon
+        Friend ReadOnly Property ApplicationIcon() As System.Drawing.Icon
             Get
                 Dim obj As Object = ResourceManager.GetObject("ApplicationIcon", resourceCulture)
                 Return CType(obj, Global.System.Drawing.Icon)
@@ -57,7 +57,7 @@ Namespace Localization
         '''<summary>
         '''  Looks up a localized resource of type System.Drawing.Bitmap.
         '''</summary>
-        Friend ReadOnly Property GetBitmap() As System.Drawing.Bitmap
+        Friend ReadOnly Property TabCross() As System.Drawing.Bitmap
             Get
                 Dim obj As Object = ResourceManager.GetObject("TabCross", resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
@@ -67,7 +67,7 @@ Namespace Localization
         '''<summary>
         '''  Looks up a localized resource of type System.Drawing.Bitmap.
         '''</summary>
-        Friend ReadOnly Property GetSecondaryBitmap() As System.Drawing.Bitmap
+        Friend ReadOnly Property TabCrossDisabled() As System.Drawing.Bitmap
             Get
                 Dim obj As Object = ResourceManager.GetObject("TabCrossDisabled", resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)

@@ -48,7 +48,7 @@ Namespace Renderers
             Dim entry As MdiTabMenuItem = TryCast(e.Item, MdiTabMenuItem)
             If entry Is Nothing Then
                 MyBase.OnRenderItemText(e)
-                If tab IsNot Nothing Then e.Graphics.DrawImage(If(tab.IsActive, Localization.GetBitmap, Localization.GetSecondaryBitmap), CrossBounds(tab))
+                If tab IsNot Nothing Then e.Graphics.DrawImage(If(tab.IsActive, Localization.TabCross, Localization.TabCrossDisabled), CrossBounds(tab))
                 Return
             End If
             If Not entry.IsTabVisible Then e.TextColor = SystemColors.GrayText
